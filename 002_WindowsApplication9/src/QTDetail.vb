@@ -18,10 +18,10 @@ Public Class QTDetail
         If e.Column Is DataTable.Columns("商品コード") Then
             ' Runs before the new code is stored, so the lookup uses ProposedValue. A non-numeric
             ' code makes CInt throw; an unknown code leaves no rows and Rows(0) throws.
-            Dim qt As QTClientInfo = New QTClientInfo
-            ' Every lookup reuses the "clientinfo" table in the shared DataSet, replacing the
+            Dim qt As QTProductInfo = New QTProductInfo
+            ' Every lookup reuses the "productinfo" table in the shared DataSet, replacing the
             ' previous lookup's rows.
-            qt.Name = "clientinfo"
+            qt.Name = "productinfo"
             qt.Connection = Connection
             qt.DataSet = DataSet
             qt.Where = "商品コード = " & CInt(e.ProposedValue)
@@ -33,9 +33,9 @@ Public Class QTDetail
     End Sub
 
     '商品情報を取得するモジュール
-    Public Sub GetClientInfo(ByVal RowNumber As Integer)
-        Dim qt As QTClientInfo = New QTClientInfo
-        qt.Name = "clientinfo"
+    Public Sub GetProductInfo(ByVal RowNumber As Integer)
+        Dim qt As QTProductInfo = New QTProductInfo
+        qt.Name = "productinfo"
         qt.Connection = Connection
         qt.DataSet = DataSet
         qt.Where = "商品コード = " & DataTable.Rows(RowNumber).Item("商品コード")

@@ -96,7 +96,7 @@ Public Class Form1Tests
             Assert.Equal(New Object() {10248, 4, "もも", 300D, 10}, table.Rows(0).ItemArray)
             Dim detail As QTDetail = GetType(Form1).GetField("QTDetail1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
             table.Rows(1)("単価") = 1D
-            detail.GetClientInfo(1)
+            detail.GetProductInfo(1)
             Assert.Equal(New Object() {10248, 3, "ぶどう", 450D, 2}, table.Rows(1).ItemArray)
         End Using
     End Sub

@@ -1,4 +1,4 @@
-Public Class QTClientInfo
+Public Class QTProductInfo
     Inherits QueryTable
 
     Public Sub New()
