@@ -28,7 +28,6 @@ Public Class QTDetail
             qt.GetResultSet()
             e.Row("商品名") = qt.DataTable.Rows(0).Item("商品名")
             e.Row("単価") = qt.DataTable.Rows(0).Item("単価")
-        Else
         End If
     End Sub
 
